@@ -31,19 +31,19 @@ Public Class Form1Tests
     ' Runs an action that shows a modal message box; a timer reads the box's text and closes it.
     Private Shared Function MessageOf(ByVal action As Action) As String
         Dim text As String = Nothing
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each box As Form In Application.OpenForms
-                                       If box.GetType().Name.Contains("MessageBox") Then
-                                           text = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
-                                           box.Close()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        action()
-        timer.Dispose()
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       For Each box As Form In Application.OpenForms
+                                           If box.GetType().Name.Contains("MessageBox") Then
+                                               text = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+                                               box.Close()
+                                               Exit For
+                                           End If
+                                       Next
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
         Return text
     End Function
 
