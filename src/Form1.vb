@@ -59,9 +59,9 @@ Public Class Form1
         Dim y As Integer ' Курс. позиция на чем ходили
         Dim x As Integer
         ' Decodes row and column from the panel position. It must mirror InitializeNButton, where
-        ' Top uses otstupx and Left uses otstupy, and 25 must equal bsize.
-        y = ((LastButton.Top - otstupx) / 25) + 1
-        x = ((LastButton.Left - otstupy) / 25) + 1
+        ' Top uses otstupx and Left uses otstupy.
+        y = ((LastButton.Top - otstupx) / bsize) + 1
+        x = ((LastButton.Left - otstupy) / bsize) + 1
         'n - Номер ячейки, куда ходим
         dif = Math.Abs(((y - 1) * 8 + x) - n)
         ' Cells are numbered n = (row-1)*8 + col, so a knight jump changes n by 6, 10, 15 or 17.
@@ -77,8 +77,8 @@ Public Class Form1
         Dim CurButton As Panel, n As Integer
         CurButton = sender
         Dim x As Integer, y As Integer
-        y = ((CurButton.Top - otstupx) / 25) + 1
-        x = ((CurButton.Left - otstupy) / 25) + 1
+        y = ((CurButton.Top - otstupx) / bsize) + 1
+        x = ((CurButton.Left - otstupy) / bsize) + 1
         n = ((y - 1) * 8 + x)
         If CanMove(n) Then ' если можно ходить на эту ячейку то рисуем все
             If LastButton Is Nothing = False Then
