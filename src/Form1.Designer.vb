@@ -20,7 +20,7 @@ Partial Class Form1
     Friend WithEvents LabelMove As System.Windows.Forms.Label
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
-    Private Overloads Sub InitializeComponent()
+    Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Form1))
         Me.MainMenu = New System.Windows.Forms.MainMenu
         Me.MFile = New System.Windows.Forms.MenuItem
